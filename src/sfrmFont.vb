@@ -123,6 +123,7 @@ Public Class sfrmFont
     End Sub
 
     Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         mCurrent = DataGridView1.CurrentRow.Index
         ' The first selection event is skipped, so Load draws the first glyph itself.
         If Not mFirst Then
