@@ -10,6 +10,8 @@ Friend Module UI
 
     Private Function StartWorker() As Thread
         Dim t As New Thread(Sub()
+                                ' A failure in a form's event or a step ends the test, not in a dialog.
+                                Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
                                 For Each body In Work.GetConsumingEnumerable()
                                     body()
                                 Next
@@ -36,17 +38,17 @@ Friend Module UI
     End Sub
 
     ' Calls open, which shows a modal form, and runs each step in turn on the next form that comes
-    ' on top, once it is visible.
+    ' on top, once it is visible; a message box past the last step is cancelled, and kept in Said.
     Sub Modal(ByVal open As Action, ByVal ParamArray steps() As Action(Of Form))
         Dim shown As Form = Top(), i As Integer = 0
         Said.Clear()
         Using t As New Windows.Forms.Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    Dim top As Form = UI.Top()
-                                   If i < steps.Length AndAlso top IsNot Nothing AndAlso top IsNot shown Then
+                                   If top IsNot Nothing AndAlso top IsNot shown AndAlso (i < steps.Length OrElse top.GetType().Name = "MessageBoxForm") Then
                                        shown = top
                                        i += 1
-                                       top.BeginInvoke(steps(i - 1), top)
+                                       top.BeginInvoke(If(i <= steps.Length, steps(i - 1), Answer(DialogResult.Cancel)), top)
                                    End If
                                End Sub
             t.Start()
