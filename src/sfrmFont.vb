@@ -22,9 +22,9 @@ Public Class sfrmFont
                 For i = 0 To 127
                     For j = 0 To 4
                         ' Each cell holds five two-digit hex bytes joined by commas, so the bytes
-                        ' start at offsets 0, 3, 6, 9 and 12. An empty or short cell makes
-                        ' Substring throw, which lands in the Catch below.
-                        mFontData(0) = Val("&H" + DataGridView1.Rows(i).Cells(1).Value.ToString.Substring(j * 3, 2))
+                        ' start at offsets 0, 3, 6, 9 and 12. An empty or short cell goes as a
+                        ' blank glyph, as Save writes it.
+                        mFontData(0) = Val("&H" + IIf(Len(DataGridView1.Rows(i).Cells(1).Value) < 14, "00,00,00,00,00", DataGridView1.Rows(i).Cells(1).Value).ToString.Substring(j * 3, 2))
                         SerialPort1.Write(mFontData, 0, 1)
                     Next
                 Next
@@ -136,7 +136,7 @@ Public Class sfrmFont
     Private Sub DispFont(ByVal mFont As String)
         Dim i, j, k As Integer
 
-        If mFont = "" Then
+        If Len(mFont) < 14 Then
             For i = 0 To 4
                 For j = 0 To 6
                     B(i, j).BackColor = SystemColors.Control

@@ -42,7 +42,7 @@ Public Class EditorTests
         UI.Run(Sub()
                    Dim lit As Color = Nothing, unlit As Color = Nothing
                    InEditor(Main.Button1, Sub()
-                                              Editor.DataGridView1.Rows(1).Cells(1).Value = ""
+                                              Editor.DataGridView1.Rows(1).Cells(1).Value = "05"
                                               Editor.DataGridView1.Rows(2).Cells(1).Value = "7F,7F,7F,7F,7F"
                                               Editor.DataGridView1.CurrentCell = Editor.DataGridView1.Rows(2).Cells(0)
                                               Editor.DataGridView1.CurrentCell = Editor.DataGridView1.Rows(1).Cells(0)

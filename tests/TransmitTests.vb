@@ -43,12 +43,12 @@ Public Class TransmitTests
 
     <Fact>
     Public Sub TransmitSendsTheGridToTheDisplay()
-        Dim glyph As Func(Of Integer, String) = Function(i) $"{i:X2},01,02,03,{127 - i:X2}"
+        Dim glyph As Func(Of Integer, String) = Function(i) If(i = 3, Nothing, $"{i:X2},01,02,03,{127 - i:X2}")
         Assert.Equal("OK. ", Transmit(Line(True), glyph))
         UI.Run(Sub() Assert.Equal(DialogResult.OK, Editor.DialogResult))
         Assert.Equal("F0", Display.StandardOutput.ReadLine())
         For i = 0 To 127
-            Assert.Equal(glyph(i), Display.StandardOutput.ReadLine())
+            Assert.Equal(If(glyph(i), "00,00,00,00,00"), Display.StandardOutput.ReadLine())
         Next
     End Sub
 

@@ -39,8 +39,9 @@ Friend Module UI
 
     ' Calls open, which shows a modal form, and runs each step in turn on the next form that comes
     ' on top, once it is visible; a message box past the last step is cancelled, and kept in Said.
+    ' A step that throws closes its form and fails the test, as BeginInvoke would swallow it.
     Sub Modal(ByVal open As Action, ByVal ParamArray steps() As Action(Of Form))
-        Dim shown As Form = Top(), i As Integer = 0
+        Dim shown As Form = Top(), i As Integer = 0, failure As Exception = Nothing
         Said.Clear()
         Using t As New Windows.Forms.Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
@@ -48,12 +49,21 @@ Friend Module UI
                                    If top IsNot Nothing AndAlso top IsNot shown AndAlso (i < steps.Length OrElse top.GetType().Name = "MessageBoxForm") Then
                                        shown = top
                                        i += 1
-                                       top.BeginInvoke(If(i <= steps.Length, steps(i - 1), Answer(DialogResult.Cancel)), top)
+                                       Dim [step] As Action(Of Form) = If(i <= steps.Length, steps(i - 1), Answer(DialogResult.Cancel))
+                                       top.BeginInvoke(CType(Sub(f As Form)
+                                                                 Try
+                                                                     [step](f)
+                                                                 Catch ex As Exception
+                                                                     failure = ex
+                                                                     f.Close()
+                                                                 End Try
+                                                             End Sub, Action(Of Form)), top)
                                    End If
                                End Sub
             t.Start()
             open()
         End Using
+        If failure IsNot Nothing Then System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
     Private Function Top() As Form
