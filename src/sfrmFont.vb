@@ -194,7 +194,7 @@ Public Class sfrmFont
     Private Function LoadVal(ByVal mFileName As String) As Boolean
         Dim mValue As String
         Dim i As Integer
-        mValue = My.Computer.FileSystem.ReadAllText(mFileName).ToString
+        mValue = My.Computer.FileSystem.ReadAllText(mFileName)
         On Error GoTo L0
         For i = 0 To 127
             ' Each stored line is 14 characters plus CR LF, so row i starts at i × 16. A file too
