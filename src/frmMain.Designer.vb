@@ -24,8 +24,8 @@ Partial Class frmMain
     Private Sub InitializeComponent()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.ComboBox1 = New System.Windows.Forms.ComboBox()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.CharacterFont_Button = New System.Windows.Forms.Button()
+        Me.CodePage_Button = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'Label1
@@ -43,31 +43,31 @@ Partial Class frmMain
         Me.ComboBox1.Size = New System.Drawing.Size(143, 20)
         Me.ComboBox1.TabIndex = 1
         '
-        'Button1
+        'CharacterFont_Button
         '
-        Me.Button1.Location = New System.Drawing.Point(12, 44)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(211, 29)
-        Me.Button1.TabIndex = 2
-        Me.Button1.Text = "Character Font"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.CharacterFont_Button.Location = New System.Drawing.Point(12, 44)
+        Me.CharacterFont_Button.Name = "CharacterFont_Button"
+        Me.CharacterFont_Button.Size = New System.Drawing.Size(211, 29)
+        Me.CharacterFont_Button.TabIndex = 2
+        Me.CharacterFont_Button.Text = "Character Font"
+        Me.CharacterFont_Button.UseVisualStyleBackColor = True
         '
-        'Button2
+        'CodePage_Button
         '
-        Me.Button2.Location = New System.Drawing.Point(12, 79)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(211, 29)
-        Me.Button2.TabIndex = 3
-        Me.Button2.Text = "Code Page Font"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.CodePage_Button.Location = New System.Drawing.Point(12, 79)
+        Me.CodePage_Button.Name = "CodePage_Button"
+        Me.CodePage_Button.Size = New System.Drawing.Size(211, 29)
+        Me.CodePage_Button.TabIndex = 3
+        Me.CodePage_Button.Text = "Code Page Font"
+        Me.CodePage_Button.UseVisualStyleBackColor = True
         '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(235, 120)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.CodePage_Button)
+        Me.Controls.Add(Me.CharacterFont_Button)
         Me.Controls.Add(Me.ComboBox1)
         Me.Controls.Add(Me.Label1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
@@ -80,6 +80,6 @@ Partial Class frmMain
     End Sub
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents CharacterFont_Button As System.Windows.Forms.Button
+    Friend WithEvents CodePage_Button As System.Windows.Forms.Button
 End Class

@@ -8,8 +8,8 @@ Public Class frmMain
         MyCOMPort = ComboBox1.Text
     End Sub
 
-    Private Sub Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, Button2.Click
-        sCodePage = sender Is Button2
+    Private Sub Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CharacterFont_Button.Click, CodePage_Button.Click
+        sCodePage = sender Is CodePage_Button
         MyTitle = CType(sender, Button).Text
         sfrmFont.ShowDialog()
     End Sub

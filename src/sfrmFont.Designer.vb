@@ -31,8 +31,8 @@ Partial Class sfrmFont
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
         Me.ASCII = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Font = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.Load_Button = New System.Windows.Forms.Button()
+        Me.Save_Button = New System.Windows.Forms.Button()
         Me.SerialPort1 = New System.IO.Ports.SerialPort(Me.components)
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
@@ -107,23 +107,23 @@ Partial Class sfrmFont
         Me.Font.Name = "Font"
         Me.Font.Width = 160
         '
-        'Button1
+        'Load_Button
         '
-        Me.Button1.Location = New System.Drawing.Point(254, 240)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(143, 29)
-        Me.Button1.TabIndex = 2
-        Me.Button1.Text = "Load Fonts From File"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.Load_Button.Location = New System.Drawing.Point(254, 240)
+        Me.Load_Button.Name = "Load_Button"
+        Me.Load_Button.Size = New System.Drawing.Size(143, 29)
+        Me.Load_Button.TabIndex = 2
+        Me.Load_Button.Text = "Load Fonts From File"
+        Me.Load_Button.UseVisualStyleBackColor = True
         '
-        'Button2
+        'Save_Button
         '
-        Me.Button2.Location = New System.Drawing.Point(254, 275)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(143, 29)
-        Me.Button2.TabIndex = 3
-        Me.Button2.Text = "Save Fonts To File"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.Save_Button.Location = New System.Drawing.Point(254, 275)
+        Me.Save_Button.Name = "Save_Button"
+        Me.Save_Button.Size = New System.Drawing.Size(143, 29)
+        Me.Save_Button.TabIndex = 3
+        Me.Save_Button.Text = "Save Fonts To File"
+        Me.Save_Button.UseVisualStyleBackColor = True
         '
         'OpenFileDialog1
         '
@@ -137,8 +137,8 @@ Partial Class sfrmFont
         Me.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.CancelButton = Me.Cancel_Button
         Me.ClientSize = New System.Drawing.Size(415, 358)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.Save_Button)
+        Me.Controls.Add(Me.Load_Button)
         Me.Controls.Add(Me.DataGridView1)
         Me.Controls.Add(Me.TableLayoutPanel1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -158,8 +158,8 @@ Partial Class sfrmFont
     Friend WithEvents OK_Button As System.Windows.Forms.Button
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Load_Button As System.Windows.Forms.Button
+    Friend WithEvents Save_Button As System.Windows.Forms.Button
     Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog

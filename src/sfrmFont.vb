@@ -255,12 +255,12 @@ L0:
         Return True
     End Function
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Load_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Load_Button.Click
         LoadFont()
         DispFont(DataGridView1.Rows(mCurrent).Cells(1).Value)
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Save_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Save_Button.Click
         ' Passing "" always shows the save dialog.
         SaveFont("")
     End Sub

@@ -18,8 +18,8 @@ Public Class EditorTests
     <Fact>
     Public Sub SwitchingTablesRelabelsAndClearsAndReopeningKeeps()
         UI.Run(Sub()
-                   InEditor(Main.Button2, Sub() Exit Sub)
-                   InEditor(Main.Button1, Sub()
+                   InEditor(Main.CodePage_Button, Sub() Exit Sub)
+                   InEditor(Main.CharacterFont_Button, Sub()
                                               Editor.DataGridView1.CurrentCell = Editor.DataGridView1.Rows(0).Cells(0)
                                               Dot(0, 0).PerformClick()
                                           End Sub)
@@ -27,9 +27,9 @@ Public Class EditorTests
                    Assert.Equal(DialogResult.Cancel, Editor.DialogResult)
                    Assert.Equal("7F", Cell(127, 0))
                    Assert.Equal("", Cell(1, 1))
-                   InEditor(Main.Button1, Sub() Exit Sub)
+                   InEditor(Main.CharacterFont_Button, Sub() Exit Sub)
                    Assert.Equal("01,00,00,00,00", Cell(0, 1))
-                   InEditor(Main.Button2, Sub() Exit Sub)
+                   InEditor(Main.CodePage_Button, Sub() Exit Sub)
                    Assert.Equal("Code Page Font", Editor.Text)
                    Assert.Equal("80", Cell(0, 0))
                    Assert.Equal("FF", Cell(127, 0))
@@ -41,7 +41,7 @@ Public Class EditorTests
     Public Sub ClickingDotsWritesTheRowAndSelectingARowDrawsIt()
         UI.Run(Sub()
                    Dim lit As Color = Nothing, unlit As Color = Nothing
-                   InEditor(Main.Button1, Sub()
+                   InEditor(Main.CharacterFont_Button, Sub()
                                               Editor.DataGridView1.Rows(1).Cells(1).Value = "05"
                                               Editor.DataGridView1.Rows(2).Cells(1).Value = "7F,7F,7F,7F,7F"
                                               Editor.DataGridView1.CurrentCell = Editor.DataGridView1.Rows(2).Cells(0)
@@ -69,7 +69,7 @@ Public Class EditorTests
         File.WriteAllText(part, "7F,7F,7F,7F,7F" + vbCrLf)
         UI.Run(Sub()
                    Dim loaded, loadedPart As Boolean
-                   InEditor(Main.Button1, Sub()
+                   InEditor(Main.CharacterFont_Button, Sub()
                                               loaded = CallEditor("LoadVal", full)
                                               loadedPart = CallEditor("LoadVal", part)
                                           End Sub)
@@ -86,7 +86,7 @@ Public Class EditorTests
         Dim name As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() + ".fnt")
         UI.Run(Sub()
                    Dim saved, loaded As Boolean
-                   InEditor(Main.Button1, Sub()
+                   InEditor(Main.CharacterFont_Button, Sub()
                                               Editor.DataGridView1.Rows(0).Cells(1).Value = "05,00,7F,00,00"
                                               Editor.DataGridView1.Rows(1).Cells(1).Value = "05"
                                               Editor.DataGridView1.Rows(2).Cells(1).Value = Nothing
@@ -109,16 +109,16 @@ Public Class EditorTests
         UI.Run(Sub()
                    Dim refused, replaced, again As Boolean
                    Module1.WrFile = ""
-                   InEditor(Main.Button1, Sub() refused = CallEditor("SaveCurrentVal", name), UI.Answer(DialogResult.No))
+                   InEditor(Main.CharacterFont_Button, Sub() refused = CallEditor("SaveCurrentVal", name), UI.Answer(DialogResult.No))
                    Assert.False(refused)
                    Assert.Equal("keep", File.ReadAllText(name))
                    Assert.Contains("overwrite", Assert.Single(UI.Said))
-                   InEditor(Main.Button1, Sub() replaced = CallEditor("SaveCurrentVal", name), UI.Answer(DialogResult.Yes))
+                   InEditor(Main.CharacterFont_Button, Sub() replaced = CallEditor("SaveCurrentVal", name), UI.Answer(DialogResult.Yes))
                    Assert.True(replaced)
                    Assert.Equal(128, File.ReadAllLines(name).Length)
                    ' The file last loaded or saved is written over without asking.
                    Module1.WrFile = name
-                   InEditor(Main.Button1, Sub() again = CallEditor("SaveCurrentVal", name))
+                   InEditor(Main.CharacterFont_Button, Sub() again = CallEditor("SaveCurrentVal", name))
                    Assert.True(again)
                    Assert.Empty(UI.Said)
                End Sub)

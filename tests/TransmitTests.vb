@@ -28,7 +28,7 @@ Public Class TransmitTests
         UI.Run(Sub()
                    Main.Show()
                    Main.ComboBox1.Text = port
-                   UI.Modal(AddressOf Main.Button1.PerformClick,
+                   UI.Modal(AddressOf Main.CharacterFont_Button.PerformClick,
                             Sub(f)
                                 For i = 0 To 127
                                     Editor.DataGridView1.Rows(i).Cells(1).Value = glyph(i)
